@@ -53,7 +53,7 @@ Public Class OBJIFrame
             m_objectwrp.margin_top = 3
             m_objectwrp.margin_bottom = 3
             m_objectwrp.margin_left = 0
-            m_objectwrp.margin_left = 0
+            m_objectwrp.margin_right = 0
 
             m_objectwrp.IsFullWidth = -1
         End If
