@@ -1,9 +1,13 @@
-' The host's part: LMIFrameHost.exe FILE [--mobile] [--frame] [--export HTMLFILE] [--preview PNGFILE] [--copy FILE2]
+' The host's part: creates the element, then exports, draws or copies it, or shows it in a window.
 Module Host
     Private m_kernel As CLMKernel
 
     <STAThread>
     Sub Main(args As String())
+        If args.Length = 0 Then
+            Console.WriteLine("Usage: LMIFrameHost.exe FILE [--mobile] [--frame] [--export HTMLFILE] [--preview PNGFILE] [--copy FILE2]")
+            Return
+        End If
         Dim file = Path.GetFullPath(args(0))
         Dim opts = args.ToList()
         m_kernel = New CLMKernel(Path.GetDirectoryName(file)) With {.isjQueryMobileVersion = opts.Contains("--mobile")}
