@@ -32,7 +32,7 @@ Partial Public Class TabIFrame
 
     Public Sub Reset(ByVal objmanage As OBJIFrame, ByVal obj As CLMObject)
 
-        ' While this flag is False, both change handlers exit at once, so control updates made
+        ' While this flag is False, the change handlers exit at once, so control updates made
         ' during Init record no undo step.
         m_blnInitDone = False
 
