@@ -140,13 +140,17 @@ Public Class OBJIFrame
             If (System.IO.File.Exists(imgtn)) Then
                 Dim bmp = New CBmp(imgtn)
                 If bmp.Active() Then
-                    graf.FillRectangle(New SolidBrush(Color.FromArgb(A, R, G)), xi, yi, wi, hi)
+                    Using brush As New SolidBrush(Color.FromArgb(A, R, G))
+                        graf.FillRectangle(brush, xi, yi, wi, hi)
+                    End Using
                     bmp.Draw(graf, xi + (wi - bmp.Width) / 2, yi + (hi - bmp.Height) / 2)
                     Return
                 End If
             End If
         End If
-        graf.FillRectangle(New SolidBrush(Color.FromArgb(A, R, G)), xi, yi, wi, hi)
+        Using brush As New SolidBrush(Color.FromArgb(A, R, G))
+            graf.FillRectangle(brush, xi, yi, wi, hi)
+        End Using
         graf.DrawRectangle(Pens.Black, xi, yi, wi - 1, hi - 1)
         ' The icon is centred using the object's stored w and h, not wi and hi. Example: w 400 and
         ' icon width 40 give about 180 px from xi.
