@@ -41,7 +41,7 @@ Public Class OBJIFrame
     ''' it. In the mobile layout the element is full width with 3 px vertical margins.
     ''' </summary>
     Public Overrides Sub Init(objet As Object)
-          m_privateobjectwrp = objet
+        m_privateobjectwrp = objet
         m_objectwrp.GetKernel(m_kernel)
         m_netcomclass = New IFramePropertyClass(m_objectwrp, Me)
         m_bmpDraw = m_ResMan.GetObject("ImageDraw")
@@ -83,8 +83,6 @@ Public Class OBJIFrame
     ''' False, but fields read before the failure keep their new values.
     ''' </summary>
     Public Overrides Function Load(fio As KernFileIO.KernFileIO) As Boolean
-        Dim h As String = ""
-
         Try
             fio.LoadStringW(m_src)
             ' "NULL" is the stored marker for an empty source. Other sources are stored relative
@@ -114,8 +112,7 @@ Public Class OBJIFrame
         If m_src = "" Then
             fio.WriteString("NULL")
         Else
-            Dim a = m_kernel.FileToRelatifPath(m_src)
-            fio.WriteString(a)
+            fio.WriteString(m_kernel.FileToRelatifPath(m_src))
         End If
         fio.WriteString(m_scrolling)
         fio.WriteString(m_backgroundColor)
@@ -164,11 +161,10 @@ Public Class OBJIFrame
     End Sub
 
     Public Overrides Function ExportCSSObject(Fio As KernFileIO.KernFileIO, strCSSObj As String, strCSSFrame As String, userid As String, zindex As Integer, visible As Boolean, x As Integer, y As Integer, w As Integer, h As Integer) As Boolean
-        Dim nbChar = strCSSFrame.Count
         ' With no frame markup, only the base CSS is written. With frame markup, the inner div
         ' also gets an explicit size because the iframe fills 100% of it. Example: userid "obj1",
         ' w 400, h 300 give "#obj1Inner {width:400px;height:300px;}".
-        If nbChar <= 0 Then
+        If strCSSFrame.Count <= 0 Then
             MyBase.ExportCSSObject(Fio, strCSSObj, strCSSFrame, userid, zindex, visible, x, y, w, h)
             Return True
         End If
@@ -231,8 +227,7 @@ Public Class OBJIFrame
     End Function
 
     Public Overrides Function GetPresetName() As String
-        Dim name As String = m_ResMan.GetString("RES_ABRVNAME")
-        Return name
+        Return m_ResMan.GetString("RES_ABRVNAME")
     End Function
 
     Public Overrides Function GetPropertyClass() As Object
