@@ -120,8 +120,8 @@ Public Class OBJIFrame
     End Function
 
     Public Overrides Sub Draw(graf As System.Drawing.Graphics, xi As Integer, yi As Integer, wi As Integer, hi As Integer)
-        Dim opacite As Double, R, G, VB, A As Integer
-        m_kernel.FindColorInPalette(m_backgroundColor, opacite, A, R, G, VB, -1)
+        Dim opacite As Double, R, G, B, unused As Integer
+        m_kernel.FindColorInPalette(m_backgroundColor, opacite, R, G, B, unused, -1)
         Dim xpos, ypos As Integer
         ' For a .pag source, the preview uses a thumbnail in the same folder, trying .png before
         ' .gif. Example: C:\site\home.pag gives C:\site\~tn_home.png. When that image loads, the
@@ -137,7 +137,7 @@ Public Class OBJIFrame
             If (System.IO.File.Exists(imgtn)) Then
                 Dim bmp = New CBmp(imgtn)
                 If bmp.Active() Then
-                    Using brush As New SolidBrush(Color.FromArgb(A, R, G))
+                    Using brush As New SolidBrush(Color.FromArgb(R, G, B))
                         graf.FillRectangle(brush, xi, yi, wi, hi)
                     End Using
                     bmp.Draw(graf, xi + (wi - bmp.Width) / 2, yi + (hi - bmp.Height) / 2)
@@ -145,7 +145,7 @@ Public Class OBJIFrame
                 End If
             End If
         End If
-        Using brush As New SolidBrush(Color.FromArgb(A, R, G))
+        Using brush As New SolidBrush(Color.FromArgb(R, G, B))
             graf.FillRectangle(brush, xi, yi, wi, hi)
         End Using
         graf.DrawRectangle(Pens.Black, xi, yi, wi - 1, hi - 1)
@@ -186,14 +186,14 @@ Public Class OBJIFrame
             filesrc = m_src
         End If
         Dim bkcol As String
-        Dim opacite As Double, A, R, G, B As Integer
-        m_kernel.FindColorInPalette(m_backgroundColor, opacite, A, R, G, B, -1)
+        Dim opacite As Double, R, G, B, unused As Integer
+        m_kernel.FindColorInPalette(m_backgroundColor, opacite, R, G, B, unused, -1)
         ' An opacity below 1 gives a transparent background. Otherwise three colour components are
         ' written as two hex digits each.
         If opacite < 1 Then
             bkcol = "allowtransparency=true style=""background-color:transparent;"""
         Else
-            bkcol = "allowtransparency=true style=""background-color: #" & Strings.Right("00" & Hex$(A), 2) & Strings.Right("00" & Hex$(R), 2) & Strings.Right("00" & Hex$(G), 2) & ";"""
+            bkcol = "allowtransparency=true style=""background-color: #" & Strings.Right("00" & Hex$(R), 2) & Strings.Right("00" & Hex$(G), 2) & Strings.Right("00" & Hex$(B), 2) & ";"""
         End If
 
         If strFrameStart.Count > 0 Then
