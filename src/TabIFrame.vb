@@ -43,7 +43,7 @@ Partial Public Class TabIFrame
 
     End Sub
 
-    Private Sub UcLibBorderColor_SettingChanged() Handles UcLibColorBackground.SettingChanged
+    Private Sub UcLibColorBackground_SettingChanged() Handles UcLibColorBackground.SettingChanged
         If m_blnInitDone = False Then Exit Sub
         m_kernel.PushUndoModifyObject(m_objwrp, False)
 
