@@ -61,11 +61,11 @@ Partial Public Class TabIFrame
         ' unchanged but still pushes undo and refreshes.
         Select Case (ComboSrolling.SelectedIndex)
             Case 0
-                m_IFrame.m_scrolling = "yes"
+                m_IFrame.m_scrolling = OBJIFrame.settingYes
             Case 1
-                m_IFrame.m_scrolling = "no"
+                m_IFrame.m_scrolling = OBJIFrame.settingNo
             Case 2
-                m_IFrame.m_scrolling = "auto"
+                m_IFrame.m_scrolling = OBJIFrame.settingAuto
         End Select
         m_kernel.ReflectPropertyChange(m_objwrp.objectname)
     End Sub
